@@ -1,0 +1,100 @@
+' WELVOVIA's jobs (W1 to W5 of the project's job list) through Form1 as the program shows it. W6
+' only calls End, which would end the test run, so it has no test.
+Public Class BackupTests
+    Inherits Prueba
+
+    Private ReadOnly Carpeta As String = IO.Path.Combine(Datos, "respaldos") & "/"
+
+    ' The connection file as RegistroSidope's DSNCrFile writes it.
+    Private Function Abrir() As WELVOVIA.Form1
+        IO.File.WriteAllLines(Dsn, {"[ODBC]", "DRIVER=SQL Server", "UID=sa", "PWd=clave", "Network=TCP", "LANGUAGE=Español", "DATABASE=SIDOPE", "WSID=EQUIPO", "APP=Sistema operativo Microsoft® Windows®", "SERVER=EQUIPO\SQLEXPRESS"})
+        Dim Pantalla As New WELVOVIA.Form1
+        Pantalla.Show()
+        Return Pantalla
+    End Function
+
+    Private Shared Function Contar(ByVal Base As String, ByVal Sql As String) As Integer
+        Try
+            Return Filas(Base, Sql).Count
+        Catch
+            Return -1
+        End Try
+    End Function
+
+    <Xunit.Fact>
+    Public Sub W1_AbreLaConexionYListaLosRespaldosGuardados()
+        Abrir()
+        Xunit.Assert.Single(Mensajes)
+        Xunit.Assert.Empty(Filas("master", "SELECT * FROM DBBACKUP"))
+        Ejecutar("master", "INSERT INTO DBBACKUP (NOM_BACKUP,DIR_BACKUP) VALUES ('SIDOPE','/respaldos/')")
+        Dim Pantalla = Abrir()
+        Xunit.Assert.Equal({"EQUIPO", "SQLEXPRESS", "sa", "clave"}, {Pantalla.NomServer, Pantalla.cInstanciaSQL, Pantalla.cUserConexion, Pantalla.cUserPassword})
+        Xunit.Assert.Equal({"SIDOPE"}, Pantalla.cboBaseDatos.Items.Cast(Of String)())
+        Xunit.Assert.Equal("/respaldos/", Pantalla.txtRutaGuardar.Text)
+        Xunit.Assert.Equal({"C:\Backup\", "D:\Backup\", "E:\Backup\", "F:\Backup\", "G:\Backup\", "H:\Backup\", "I:\Backup\"}, Pantalla.txtRutaGuardar.Items.Cast(Of String)())
+        Xunit.Assert.Equal("Conexion OK", Mensajes.Last())
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub W2_SinCrFileAvisaDelProblema()
+        ' Form1_Load goes on to connect with no server and fails out of Load, which ends the program,
+        ' so the test stops at the reading of the file that Load starts with.
+        Dim Pantalla As New WELVOVIA.Form1
+        Pantalla.AbreDNSConexin()
+        Xunit.Assert.StartsWith("Se presento un problema al leer el archivo: ", Mensajes.Single())
+        Xunit.Assert.Contains("CrFile.dsn", Mensajes.Single())
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub W3_RespaldaLaBaseYGuardaSuCarpeta()
+        CrearTienda()
+        Dim Pantalla = Abrir()
+        For Each Vez As Integer In {1, 2}
+            Pantalla.cboBaseDatos.Text = "SIDOPE"
+            Pantalla.txtRutaGuardar.Text = Carpeta
+            Pantalla.btnBackup.PerformClick()
+            Dim Archivo As String = Pantalla.txtRutaGuardar.Text
+            Xunit.Assert.Equal(Carpeta & "SIDOPE-" & Today.ToString("dd-MM-yyyy") & "-", Archivo.Substring(0, Carpeta.Length + 18))
+            Xunit.Assert.True(Esperar(Function() IO.File.Exists(Archivo) AndAlso New IO.FileInfo(Archivo).Length > 0))
+            Dim Fila = Filas("master", "SELECT * FROM DBBACKUP").Single()
+            Xunit.Assert.Equal({"SIDOPE", Carpeta}, {Fila("NOM_BACKUP").Value, Fila("DIR_BACKUP").Value})
+            If Vez = 2 Then Xunit.Assert.Equal(TimeOfDay.ToString("h.mm"), Fila("HORA").Value)
+        Next
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub W4_ElijeElArchivoARestaurar()
+        Dim Pantalla = Abrir()
+        Archivo = IO.Path.Combine(Datos, "SIDOPE.bak")
+        IO.File.WriteAllText(Archivo, "")
+        Dialogo = Pantalla.OpenFileDialog1
+        Pantalla.btnRutaRestaurar.PerformClick()
+        Xunit.Assert.Equal("SQL Backup Files|*.bak", Pantalla.OpenFileDialog1.Filter)
+        Xunit.Assert.Equal(Archivo, Pantalla.txtRutaRestaurar.Text)
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub W5_RestauraLaBaseSoloSiSeConfirma()
+        CrearTienda()
+        Ejecutar("SIDOPE", "INSERT INTO DIVISA (TIPO_DIVI) VALUES ('USD')")
+        Dim Respaldo As String = IO.Path.Combine(Datos, "SIDOPE.bak")
+        Ejecutar("master", "BACKUP DATABASE [SIDOPE] TO DISK='" & Respaldo & "'")
+        Ejecutar("SIDOPE", "DELETE FROM DIVISA")
+        Dim Pantalla = Abrir()
+        Pantalla.cboBaseDatos.Text = "SIDOPE"
+        Pantalla.txtRutaRestaurar.Text = Respaldo
+
+        Respuesta = DialogResult.No
+        Pantalla.btnRestaurar.PerformClick()
+        Xunit.Assert.Equal(0, Contar("SIDOPE", "SELECT * FROM DIVISA"))
+
+        Respuesta = DialogResult.Yes
+        Pantalla.btnRestaurar.PerformClick()
+        Xunit.Assert.True(Esperar(Function() Contar("SIDOPE", "SELECT * FROM DIVISA") = 1))
+
+        ' With no database left to drop, the drop fails and the restore still runs.
+        Ejecutar("master", "DROP DATABASE [SIDOPE]")
+        Pantalla.btnRestaurar.PerformClick()
+        Xunit.Assert.True(Esperar(Function() Contar("SIDOPE", "SELECT * FROM DIVISA") = 1))
+    End Sub
+End Class
