@@ -33,7 +33,7 @@ Public Class Connection
     Public ConnectionTimeout As Integer = 15
     Private Sqlite As SqliteConnection
 
-    Public Shared Function Archivo(ByVal Base As String) As String
+    Private Shared Function Archivo(ByVal Base As String) As String
         Dim Carpeta As String = Environment.GetEnvironmentVariable("SQLSERVER_DATA")
         If String.IsNullOrEmpty(Carpeta) Then Carpeta = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), ".sqlserver-data")
         IO.Directory.CreateDirectory(Carpeta)
