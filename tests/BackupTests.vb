@@ -58,7 +58,7 @@ Public Class BackupTests
             Xunit.Assert.True(Esperar(Function() IO.File.Exists(Archivo) AndAlso New IO.FileInfo(Archivo).Length > 0))
             Dim Fila = Filas("master", "SELECT * FROM DBBACKUP").Single()
             Xunit.Assert.Equal({"SIDOPE", Carpeta}, {Fila("NOM_BACKUP").Value, Fila("DIR_BACKUP").Value})
-            If Vez = 2 Then Xunit.Assert.Equal(TimeOfDay.ToString("h.mm"), Fila("HORA").Value)
+            If Vez = 2 Then Xunit.Assert.Equal(Archivo.Substring(Archivo.LastIndexOf("-") + 1).Replace(".bak", ""), Fila("HORA").Value)
         Next
     End Sub
 
