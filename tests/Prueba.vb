@@ -22,18 +22,20 @@ Public MustInherit Class Prueba
         Ejecutar("SIDOPE", IO.File.ReadAllText(IO.Path.Combine(Application.StartupPath, "SIDOPE.sql")))
     End Sub
 
-    Protected Shared Sub Ejecutar(ByVal Base As String, ByVal Sql As String)
+    Private Shared Function Conectar(ByVal Base As String) As ADODB.Connection
         Dim Conexion As New ADODB.Connection With {.ConnectionString = "server=localhost;database=" & Base}
         Conexion.Open()
-        Conexion.Execute(Sql)
+        Return Conexion
+    End Function
+
+    Protected Shared Sub Ejecutar(ByVal Base As String, ByVal Sql As String)
+        Conectar(Base).Execute(Sql)
     End Sub
 
     Protected Shared Function Filas(ByVal Base As String, ByVal Sql As String) As List(Of Dictionary(Of String, ADODB.Field))
-        Dim Conexion As New ADODB.Connection With {.ConnectionString = "server=localhost;database=" & Base}
         Dim Lista As New List(Of Dictionary(Of String, ADODB.Field))
         Dim Rs As New ADODB.Recordset
-        Conexion.Open()
-        Rs.Open(Sql, Conexion)
+        Rs.Open(Sql, Conectar(Base))
         Do While Not Rs.EOF
             Lista.Add(Rs.Fields)
             Rs.MoveNext()

@@ -48,10 +48,11 @@ Public Class Connection
         Dim Servidor As String = If(Valores.ContainsKey("server"), Valores("server"), If(Valores.ContainsKey("data source"), Valores("data source"), ""))
         Dim Base As String = If(Valores.ContainsKey("database"), Valores("database"), If(Valores.ContainsKey("initial catalog"), Valores("initial catalog"), "master"))
         If Servidor.Split("\"c)(0) = "" Then Throw New InvalidOperationException("[DBNETLIB][ConnectionOpen (Connect()).]SQL Server does not exist or access denied.")
-        If Not IO.File.Exists(Archivo(Base)) AndAlso String.Compare(Base, "master", True) <> 0 Then
+        Dim Ruta As String = Archivo(Base)
+        If Not IO.File.Exists(Ruta) AndAlso String.Compare(Base, "master", True) <> 0 Then
             Throw New InvalidOperationException("Cannot open database """ & Base & """ requested by the login. The login failed.")
         End If
-        Sqlite = New SqliteConnection("Data Source=" & Archivo(Base))
+        Sqlite = New SqliteConnection("Data Source=" & Ruta)
         Sqlite.Open()
     End Sub
 
@@ -80,19 +81,20 @@ Public Class Connection
         End If
         Dim Base As String = Orden.Groups(2).Value.Replace("]]", "]") & Orden.Groups(3).Value
         Dim Disco As String = Orden.Groups(4).Value.Replace("''", "'")
-        Dim Existe As Boolean = IO.File.Exists(Archivo(Base))
+        Dim Ruta As String = Archivo(Base)
+        Dim Existe As Boolean = IO.File.Exists(Ruta)
         Select Case Orden.Groups(1).Value.ToUpperInvariant()
             Case "CREATE"
                 If Existe Then Throw New InvalidOperationException("Database '" & Base & "' already exists. Choose a different database name.")
-                IO.File.WriteAllBytes(Archivo(Base), New Byte() {})
+                IO.File.WriteAllBytes(Ruta, New Byte() {})
             Case "DROP"
                 If Not Existe Then Throw New InvalidOperationException("Cannot drop the database '" & Base & "', because it does not exist or you do not have permission.")
-                IO.File.Delete(Archivo(Base))
+                IO.File.Delete(Ruta)
             Case "BACKUP"
                 If Not Existe Then Throw New InvalidOperationException("Database '" & Base & "' does not exist. Make sure that the name is entered correctly. BACKUP DATABASE is terminating abnormally.")
-                IO.File.Copy(Archivo(Base), Disco, True)
+                IO.File.Copy(Ruta, Disco, True)
             Case "RESTORE"
-                IO.File.Copy(Disco, Archivo(Base), True)
+                IO.File.Copy(Disco, Ruta, True)
         End Select
     End Sub
 End Class
