@@ -41,13 +41,20 @@ Public Class RegistroTests
     <Xunit.Fact>
     Public Sub R2_RegistraLaEmpresaSuLicenciaYLosCatalogosUnaVez()
         CrearTienda()
+        Dim Claves = {RegistroSidope.Configuracion.ClaveSidope, RegistroSidope.Configuracion.ClaveDemo}
+        RegistroSidope.Configuracion.ClaveSidope = "clave-1"
+        RegistroSidope.Configuracion.ClaveDemo = "clave-2"
         Dim Pantalla = Registrar()
+        RegistroSidope.Configuracion.ClaveSidope = Claves(0)
+        RegistroSidope.Configuracion.ClaveDemo = Claves(1)
         Xunit.Assert.Equal("Base de datos configurada de forma satisfactoria", Mensajes(0))
         Xunit.Assert.False(Pantalla.TextBox1.Visible)
         Xunit.Assert.Equal("001", Pantalla.lblCodSuc.Text)
         Dim Control = Filas("SIDOPE", "SELECT * FROM CONTROL").Single()
         Xunit.Assert.Equal({"001", "002", "OPTICA O'NEIL", "CARACAS"}, {Control("COD_SUC").Value, Control("NRO_SUC").Value, Control("NOM_SUC").Value, Control("CIU_SUC").Value})
         Xunit.Assert.Equal("O", Filas("SIDOPE", "SELECT * FROM ACCESO WHERE USUARIO = '00002'").Single()("PENALEMP").Value)
+        ' The two users' passwords are the settings'.
+        Xunit.Assert.Equal({"clave-1", "clave-2"}, Filas("SIDOPE", "SELECT * FROM CLAVE ORDER BY USUARIO").Select(Function(f) f("CLAVE").Value))
         Dim Sembrados = Catalogos()
         Xunit.Assert.DoesNotContain(0, Sembrados.Values)
 
@@ -64,6 +71,14 @@ Public Class RegistroTests
         Xunit.Assert.Equal(Sembrados, Catalogos())
         Xunit.Assert.Single(Filas("master", "SELECT * FROM spt_fallback_dbs"))
         Xunit.Assert.Contains("Base de datos configurada de forma satisfactoria", Mensajes.Skip(1))
+
+        ' A catalogue that cannot be written stops the registration: no success, and the code box stays.
+        Ejecutar("SIDOPE", "DELETE FROM CONTROL")
+        Ejecutar("SIDOPE", "DROP TABLE TIPOPRO")
+        Pantalla = Registrar()
+        Xunit.Assert.Contains("TIPOPRO", Mensajes.Last())
+        Xunit.Assert.True(Pantalla.TextBox1.Visible)
+        Xunit.Assert.True(Pantalla.Visible)
     End Sub
 
     <Xunit.Fact>

@@ -182,7 +182,7 @@ Public Class Form2
         End With
     End Sub
 
-    Private Sub Actualiza()
+    Private Function Actualiza() As Boolean
         Dim m As String
         Dim a As String
 
@@ -265,7 +265,7 @@ Public Class Form2
                 ' CLAVE that already has these users while ACCESO is empty would get them inserted
                 ' again.
                 If .EOF Then
-                    MiBase.Execute("Insert Into CLAVE (CLAVE,NIVEL,USUARIO,INCLUIR,MODIFICAR,ELIMINAR) Values ('0443//', '99', '00001', 'Y', 'Y', 'Y')")
+                    MiBase.Execute("Insert Into CLAVE (CLAVE,NIVEL,USUARIO,INCLUIR,MODIFICAR,ELIMINAR) Values ('" & SqlTexto(ClaveSidope) & "', '99', '00001', 'Y', 'Y', 'Y')")
                     ' The ACCESO row must exist before the three UPDATEs that follow, because they
                     ' match on Usuario and otherwise change nothing. The permission columns are
                     ' split across three statements, and each one sets the same 'O' value.
@@ -275,8 +275,8 @@ Public Class Form2
                     MiBase.Execute("Update ACCESO set MANMONE = 'O', MANTARJ = 'O', MANTBAN = 'O', MANCLIE = 'O', MANINGEM = 'O', MANCARG = 'O', MANPROF = 'O', MANLINSUB = 'O', MANCOLOR = 'O', MANCASPRO = 'O', MANPRODU = 'O', MANCOSTO = 'O', MANREGCON = 'O', MANTLAB = 'O', ASISPANT = 'O', ASISIMPR = 'O', IMPFISCA = 'O', AUTDESC = 'O', PENALEMP = 'O' Where Usuario = '00001'")
 
                     ' The second user gets the same level and the same permission set as 00001.
-                    ' Only the CLAVE value differs.
-                    MiBase.Execute("Insert Into CLAVE (CLAVE,NIVEL,USUARIO,INCLUIR,MODIFICAR,ELIMINAR) Values ('0', '99', '00002', 'Y', 'Y', 'Y')")
+                    ' Only the CLAVE value differs. Both come from the settings file.
+                    MiBase.Execute("Insert Into CLAVE (CLAVE,NIVEL,USUARIO,INCLUIR,MODIFICAR,ELIMINAR) Values ('" & SqlTexto(ClaveDemo) & "', '99', '00002', 'Y', 'Y', 'Y')")
                     MiBase.Execute("Insert Into ACCESO (USUARIO) Values ('00002')")
                     MiBase.Execute("Update ACCESO set REGCLIE = 'O', REGEXAM = 'O', ASIGSOB = 'O', VTAORD = 'O', VTADIR = 'O', PRESU = 'O', CAJA = 'O', DEVCLIE = 'O', CIERDIA = 'O', REICLIE = 'O', DESINORD = 'O', SALIINV = 'O', MONTAJE = 'O', REIMFAC = 'O', REIMORD = 'O', REIMNCR = 'O', REIMABO = 'O', COMPROV = 'O', DEVPROV = 'O', NCPROV = 'O', LIBRCOM = 'O', ACTPREC = 'O', ENVSOBR = 'O', OTRAACT = 'O', CIERMES = 'O', AJUSINV = 'O', CLAVE = 'O', AJUSRES = 'O', SINCRSIS = 'O', CONSORD = 'O', CONSVTA = 'O', CONSPRO = 'O' Where Usuario = '00002'")
                     MiBase.Execute("Update ACCESO set IMPART = 'O', IMPVALO = 'O', IMPMONINV = 'O', IMPRESE = 'O', IMPEACVSVE = 'O', IMPRESDIA= 'O', IMPETIQ = 'O', IMPLIBINV = 'O', IMPCOSRENT = 'O', IMPCOSVTA = 'O', IMPROTAVTA = 'O', IMPVTATPOT = 'O', IMPANVTAME = 'O', IMPREVTAME = 'O', IMPCOMISVT = 'O', IMPLIBRVTA = 'O', IMPANALVTA = 'O', IMPSOBPEND = 'O', IMPDESINC = 'O', IMPORDLAB = 'O', IMPTRAREP = 'O', IMPPLANTRA = 'O', IMPAJUSINV = 'O', IMPENTMER = 'O', IMPCAJPAG = 'O', IMPNCDEV = 'O', IMPLISTCLI = 'O' Where Usuario = '00002'")
@@ -519,13 +519,15 @@ Public Class Form2
                 End If
                 .Close()
             End With
+            Return True
         Catch erro As Exception
             ' One handler covers all catalogue inserts. After a failure the tables seeded earlier
-            ' keep their rows, and the remaining ones stay empty until a later run finds them
-            ' empty.
+            ' keep their rows, False stops the registration, and the remaining ones stay empty
+            ' until a later click finds them empty.
             Label8.Visible = False
             Application.DoEvents()
             MessageBox.Show(erro.Message)
+            Return False
         End Try
 
         ' end esta rutina genero la escritura en disco fisico
@@ -533,7 +535,7 @@ Public Class Form2
         ' end esta rutina genero la escritura en disco fisico
         ' en la tabla tasacam
 
-    End Sub
+    End Function
 
     Private Sub DSNCrFile()
         Dim s As Object
@@ -580,7 +582,7 @@ Public Class Form2
                 ' MiBase.
                 Registro()
                 Licencia()
-                Actualiza()
+                If Not Actualiza() Then Exit Sub
                 MsgBox("Base de datos configurada de forma satisfactoria")
                 ' The code box is hidden and its value shown in lblCodSuc, which sits at almost
                 ' the same spot, so the code can no longer be edited after a successful
