@@ -5,9 +5,9 @@ Public Class BackupTests
 
     Private ReadOnly Carpeta As String = IO.Path.Combine(Datos, "respaldos") & "/"
 
-    ' The connection file as RegistroSidope's DSNCrFile writes it.
-    Private Function Abrir() As WELVOVIA.Form1
-        IO.File.WriteAllLines(Dsn, {"[ODBC]", "DRIVER=SQL Server", "UID=sa", "PWd=clave", "Network=TCP", "LANGUAGE=Español", "DATABASE=SIDOPE", "WSID=EQUIPO", "APP=Sistema operativo Microsoft® Windows®", "SERVER=EQUIPO\SQLEXPRESS"})
+    ' By default the connection file as RegistroSidope's DSNCrFile writes it.
+    Private Function Abrir(Optional ByVal Lineas As String() = Nothing) As WELVOVIA.Form1
+        IO.File.WriteAllLines(Dsn, If(Lineas, {"[ODBC]", "DRIVER=SQL Server", "UID=sa", "PWd=clave", "Network=TCP", "LANGUAGE=Español", "DATABASE=SIDOPE", "WSID=EQUIPO", "APP=Sistema operativo Microsoft® Windows®", "SERVER=EQUIPO\SQLEXPRESS"}))
         Dim Pantalla As New WELVOVIA.Form1
         Pantalla.Show()
         Return Pantalla
@@ -33,32 +33,38 @@ Public Class BackupTests
         Xunit.Assert.Equal("/respaldos/", Pantalla.txtRutaGuardar.Text)
         Xunit.Assert.Equal({"C:\Backup\", "D:\Backup\", "E:\Backup\", "F:\Backup\", "G:\Backup\", "H:\Backup\", "I:\Backup\"}, Pantalla.txtRutaGuardar.Items.Cast(Of String)())
         Xunit.Assert.Equal("Conexion OK", Mensajes.Last())
+
+        ' SERVER before WSID and with lines after it, and the password's key in upper case.
+        Pantalla = Abrir({"[ODBC]", "SERVER=EQUIPO\SQLEXPRESS", "UID=sa", "PWD=clave", "WSID=EQUIPO", "DATABASE=SIDOPE"})
+        Xunit.Assert.Equal({"EQUIPO", "SQLEXPRESS", "sa", "clave"}, {Pantalla.NomServer, Pantalla.cInstanciaSQL, Pantalla.cUserConexion, Pantalla.cUserPassword})
     End Sub
 
     <Xunit.Fact>
     Public Sub W2_SinCrFileAvisaDelProblema()
-        ' Form1_Load goes on to connect with no server and fails out of Load, which ends the program,
-        ' so the test stops at the reading of the file that Load starts with.
         Dim Pantalla As New WELVOVIA.Form1
-        Pantalla.AbreDNSConexin()
-        Xunit.Assert.StartsWith("Se presento un problema al leer el archivo: ", Mensajes.Single())
-        Xunit.Assert.Contains("CrFile.dsn", Mensajes.Single())
+        Pantalla.Show()
+        Xunit.Assert.StartsWith("Se presento un problema al leer el archivo: ", Mensajes(0))
+        Xunit.Assert.Contains("CrFile.dsn", Mensajes(0))
+        ' The connection with no server fails next: that is shown too, and the screen stays open.
+        Xunit.Assert.Equal(2, Mensajes.Count)
+        Xunit.Assert.True(Pantalla.Visible)
     End Sub
 
     <Xunit.Fact>
     Public Sub W3_RespaldaLaBaseYGuardaSuCarpeta()
         CrearTienda()
         Dim Pantalla = Abrir()
+        Pantalla.cboBaseDatos.Text = "SIDOPE"
+        Pantalla.txtRutaGuardar.Text = Carpeta
+        ' The second click, on the same screen, backs up to the same folder.
         For Each Vez As Integer In {1, 2}
-            Pantalla.cboBaseDatos.Text = "SIDOPE"
-            Pantalla.txtRutaGuardar.Text = Carpeta
             Pantalla.btnBackup.PerformClick()
-            Dim Archivo As String = Pantalla.txtRutaGuardar.Text
-            Xunit.Assert.Equal(Carpeta & "SIDOPE-" & Today.ToString("dd-MM-yyyy") & "-", Archivo.Substring(0, Carpeta.Length + 18))
-            Xunit.Assert.True(Esperar(Function() IO.File.Exists(Archivo) AndAlso New IO.FileInfo(Archivo).Length > 0))
+            Xunit.Assert.Equal(Carpeta, Pantalla.txtRutaGuardar.Text)
             Dim Fila = Filas("master", "SELECT * FROM DBBACKUP").Single()
             Xunit.Assert.Equal({"SIDOPE", Carpeta}, {Fila("NOM_BACKUP").Value, Fila("DIR_BACKUP").Value})
-            If Vez = 2 Then Xunit.Assert.Equal(Archivo.Substring(Archivo.LastIndexOf("-") + 1).Replace(".bak", ""), Fila("HORA").Value)
+            ' The update stores the hour that the file's name holds.
+            Dim Nombre As String = "SIDOPE-" & Today.ToString("dd-MM-yyyy") & "-" & If(Vez = 2, Fila("HORA").Value, "*") & ".bak"
+            Xunit.Assert.True(Esperar(Function() IO.Directory.GetFiles(Carpeta, Nombre).Any(Function(f) New IO.FileInfo(f).Length > 0)))
         Next
     End Sub
 
@@ -92,8 +98,14 @@ Public Class BackupTests
         Pantalla.btnRestaurar.PerformClick()
         Xunit.Assert.True(Esperar(Function() Contar("SIDOPE", "SELECT * FROM DIVISA") = 1))
 
+        ' A backup file that is not there drops nothing.
+        Pantalla.txtRutaRestaurar.Text = IO.Path.Combine(Datos, "otro.bak")
+        Pantalla.btnRestaurar.PerformClick()
+        Xunit.Assert.Equal(1, Contar("SIDOPE", "SELECT * FROM DIVISA"))
+
         ' With no database left to drop, the drop fails and the restore still runs.
         Ejecutar("master", "DROP DATABASE [SIDOPE]")
+        Pantalla.txtRutaRestaurar.Text = Respaldo
         Pantalla.btnRestaurar.PerformClick()
         Xunit.Assert.True(Esperar(Function() Contar("SIDOPE", "SELECT * FROM DIVISA") = 1))
     End Sub

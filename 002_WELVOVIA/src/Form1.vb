@@ -42,11 +42,11 @@ Public Class Form1
                         lLen = Len(glDTS)
                         cInstanciaSQL = Mid(glDTS, 1, 6)
                         If cInstanciaSQL = "SERVER" Then
-                            lSube = NomServer.Length() + 9
+                            lSube = InStr(glDTS & "\", "\") + 1
                             For i As Long = 1 To lLen
                                 cInstanciaSQL = Mid(glDTS, lSube, i)
                             Next
-                            server = False
+                            iInstanciaSQL = False
                         End If
                     End If
 
@@ -64,7 +64,7 @@ Public Class Form1
                     If UserPassword Then
                         lLen = Len(glDTS)
                         cUserPassword = Mid(glDTS, 1, 3)
-                        If cUserPassword = "PWd" Then
+                        If UCase(cUserPassword) = "PWD" Then
                             For i As Long = 1 To lLen
                                 cUserPassword = Mid(glDTS, 5, i)
                             Next
@@ -100,20 +100,20 @@ Public Class Form1
 
     Private Sub btnBackup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBackup.Click
         Try
-            Dim Ruta As String
+            Dim Ruta, Archivo As String
             Ruta = txtRutaGuardar.Text
 
-            txtRutaGuardar.Text = Ruta & cboBaseDatos.Text & "-" & Today.Date.ToString("dd-MM-yyyy") & "-" & TimeOfDay.ToString("h.mm") & ".bak"
+            Archivo = Ruta & cboBaseDatos.Text & "-" & Today.Date.ToString("dd-MM-yyyy") & "-" & TimeOfDay.ToString("H.mm") & ".bak"
 
             If Not IO.Directory.Exists(Ruta) Then
                 IO.Directory.CreateDirectory(Ruta)
             End If
 
-            If IO.File.Exists(txtRutaGuardar.Text) Then
-                IO.File.Delete(txtRutaGuardar.Text)
+            If IO.File.Exists(Archivo) Then
+                IO.File.Delete(Archivo)
             End If
 
-            System.Diagnostics.Process.Start("cmd", "/ksqlcmd -S localhost\" & cInstanciaSQL & " -E" & " -Q " & """" & "BACKUP DATABASE [" & NombreSQL(cboBaseDatos.Text) & "] TO DISK='" & TextoSQL(txtRutaGuardar.Text) & "'""")
+            System.Diagnostics.Process.Start("cmd", "/ksqlcmd -S localhost\" & cInstanciaSQL & " -E" & " -Q " & """" & "BACKUP DATABASE [" & NombreSQL(cboBaseDatos.Text) & "] TO DISK='" & TextoSQL(Archivo) & "'""")
 
             With Rs
                 .Open(CrearComando("SELECT *FROM DBBACKUP where NOM_BACKUP = ?", cboBaseDatos.Text))
@@ -121,12 +121,13 @@ Public Class Form1
                 If .EOF Then
                     CrearComando("Insert Into DBBACKUP (NOM_BACKUP,DIR_BACKUP,HORA,FEC_BACKUP,COD_USU) VALUES (?,?,?,?,NULL)", cboBaseDatos.Text, Ruta, CStr(TimeOfDay), CStr(Today)).Execute()
                 ElseIf Not .EOF Then
-                    CrearComando("Update DBBACKUP set DIR_BACKUP = ?, HORA = ?, FEC_BACKUP = ? Where NOM_BACKUP = ?", Ruta, TimeOfDay.ToString("h.mm"), CStr(Today), cboBaseDatos.Text).Execute()
+                    CrearComando("Update DBBACKUP set DIR_BACKUP = ?, HORA = ?, FEC_BACKUP = ? Where NOM_BACKUP = ?", Ruta, TimeOfDay.ToString("H.mm"), CStr(Today), cboBaseDatos.Text).Execute()
                 End If
 
                 .Close()
             End With
         Catch ex As Exception
+            If Rs.State = ADODB.ObjectStateEnum.adStateOpen Then Rs.Close()
             MessageBox.Show(Err.Description)
         End Try
     End Sub
@@ -145,6 +146,7 @@ Public Class Form1
             Resp = MsgBox("Se procede a restaurar la base de datos " & cboBaseDatos.Text & ", archivo a restaurar " & txtRutaRestaurar.Text & ", seguro de ejecutar este proceso?", MsgBoxStyle.Information + MsgBoxStyle.YesNo)
 
             If Resp = MsgBoxResult.Yes Then
+                CrearComando("RESTORE VERIFYONLY FROM DISK = ?", txtRutaRestaurar.Text).Execute()
                 MiBase.Execute("DROP DATABASE [" & Replace(cboBaseDatos.Text, "]", "]]") & "]")
                 System.Diagnostics.Process.Start("cmd", "/kSqlcmd -S localhost\" & cInstanciaSQL & " -E" & " -Q " & """" & "RESTORE DATABASE [" & NombreSQL(cboBaseDatos.Text) & "] FROM DISK = '" & TextoSQL(txtRutaRestaurar.Text) & "'""")
             End If
@@ -191,7 +193,10 @@ Public Class Form1
             MsgBox("Conexion OK")
         Catch ex As Exception
             MessageBox.Show(ex.Message)
-            MiBase.Execute("CREATE TABLE DBBACKUP (ID int IDENTITY(1,1) not NULL,NOM_BACKUP nvarchar(50) NULL,DIR_BACKUP nvarchar(50) NULL,HORA nvarchar(20)  NULL,FEC_BACKUP smalldatetime NULL,COD_USU nvarchar(1) NULL)")
+            Try
+                MiBase.Execute("CREATE TABLE DBBACKUP (ID int IDENTITY(1,1) not NULL,NOM_BACKUP nvarchar(50) NULL,DIR_BACKUP nvarchar(50) NULL,HORA nvarchar(20)  NULL,FEC_BACKUP smalldatetime NULL,COD_USU nvarchar(1) NULL)")
+            Catch
+            End Try
         End Try
     End Sub
 

@@ -4,7 +4,8 @@
 ' in which each database is one SQLite file, named by the database in lower case, reached through
 ' Mono.Data.Sqlite. Any server and instance name reaches this instance; the login is not checked.
 ' The T-SQL that SQLite lacks is done here: INT IDENTITY(1,1) NOT NULL columns, and CREATE, DROP,
-' BACKUP ... TO DISK and RESTORE ... FROM DISK of a whole database.
+' BACKUP ... TO DISK and RESTORE ... FROM DISK of a whole database, and RESTORE VERIFYONLY, which
+' checks, as RESTORE does first, that the backup file is there and is a database.
 
 Public Enum CursorTypeEnum
     adOpenUnspecified = -1
@@ -16,6 +17,11 @@ End Enum
 
 Public Enum CursorLocationEnum
     adUseClient = 3
+End Enum
+
+Public Enum ObjectStateEnum
+    adStateClosed = 0
+    adStateOpen = 1
 End Enum
 
 Public Enum DataTypeEnum
@@ -72,7 +78,7 @@ Public Class Connection
     End Function
 
     Friend Sub Ejecutar(ByVal CommandText As String, ByVal Valores As IEnumerable(Of Object))
-        Dim Orden As Match = Regex.Match(CommandText, "^\s*(CREATE|DROP|BACKUP|RESTORE)\s+DATABASE\s+(?:\[((?:[^\]]|\]\])+)\]|(\w+))(?:\s+(?:TO|FROM)\s+DISK\s*=\s*'((?:[^']|'')*)')?\s*;?\s*$", RegexOptions.IgnoreCase)
+        Dim Orden As Match = Regex.Match(CommandText, "^\s*(CREATE|DROP|BACKUP|RESTORE)\s+(?:DATABASE\s+(?:\[((?:[^\]]|\]\])+)\]|(\w+))|(VERIFYONLY))(?:\s+(?:TO|FROM)\s+DISK\s*=\s*(?:'((?:[^']|'')*)'|(\?)))?\s*;?\s*$", RegexOptions.IgnoreCase)
         If Not Orden.Success Then
             Using Sentencia As SqliteCommand = Comando(CommandText, Valores)
                 Sentencia.ExecuteNonQuery()
@@ -80,7 +86,7 @@ Public Class Connection
             Return
         End If
         Dim Base As String = Orden.Groups(2).Value.Replace("]]", "]") & Orden.Groups(3).Value
-        Dim Disco As String = Orden.Groups(4).Value.Replace("''", "'")
+        Dim Disco As String = If(Orden.Groups(6).Success, Valores.First(), Orden.Groups(5).Value.Replace("''", "'"))
         Dim Ruta As String = Archivo(Base)
         Dim Existe As Boolean = IO.File.Exists(Ruta)
         Select Case Orden.Groups(1).Value.ToUpperInvariant()
@@ -94,7 +100,12 @@ Public Class Connection
                 If Not Existe Then Throw New InvalidOperationException("Database '" & Base & "' does not exist. Make sure that the name is entered correctly. BACKUP DATABASE is terminating abnormally.")
                 IO.File.Copy(Ruta, Disco, True)
             Case "RESTORE"
-                IO.File.Copy(Disco, Ruta, True)
+                If Not IO.File.Exists(Disco) Then Throw New InvalidOperationException("Cannot open backup device '" & Disco & "'. Operating system error 2(The system cannot find the file specified.)")
+                Using Respaldo As New SqliteConnection("Data Source=" & Disco & ";Read Only=True")
+                    Respaldo.Open()
+                    Call New SqliteCommand("SELECT COUNT(*) FROM sqlite_master", Respaldo).ExecuteScalar()
+                End Using
+                If Not Orden.Groups(4).Success Then IO.File.Copy(Disco, Ruta, True)
         End Select
     End Sub
 End Class
@@ -126,6 +137,12 @@ Public Class Recordset
         Filas = Leidas
         Posicion = 0
     End Sub
+
+    Public ReadOnly Property State As ObjectStateEnum
+        Get
+            Return If(Filas Is Nothing, ObjectStateEnum.adStateClosed, ObjectStateEnum.adStateOpen)
+        End Get
+    End Property
 
     Public ReadOnly Property EOF As Boolean
         Get
