@@ -7,7 +7,7 @@ Public Class Form1
     Public NomServer, cInstanciaSQL As String
     Public cUserConexion, cUserPassword As String
 
-    Sub AbreDNSConexin()
+    Sub AbreDSNConexion()
         Try
             Dim cArchivoDSN As String
             Dim miReader As IO.StreamReader
@@ -160,7 +160,7 @@ Public Class Form1
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            AbreDNSConexin()
+            AbreDSNConexion()
 
             MiBase = New ADODB.Connection
             Rs = New ADODB.Recordset
