@@ -11,64 +11,64 @@ Public Class Form1
         Try
             Dim cArchivoDSN As String
             Dim miReader As IO.StreamReader
-            Dim server As Boolean = True
+            Dim iNomServer As Boolean = True
             Dim iInstanciaSQL As Boolean = True
             Dim iUserConexion As Boolean = True
-            Dim UserPassword As Boolean = True
+            Dim iUserPassword As Boolean = True
             Dim lSube As Long = 0
             Dim lLen As Long
-            Dim glDTS As String
+            Dim cLinea As String
 
             cArchivoDSN = Application.StartupPath + "\CrFile.dsn"
             miReader = New IO.StreamReader(cArchivoDSN)
             NomServer = Nothing
             Do While (miReader.Peek <> -1)
 
-                glDTS = miReader.ReadLine
-                If String.IsNullOrEmpty(glDTS) Then
+                cLinea = miReader.ReadLine
+                If String.IsNullOrEmpty(cLinea) Then
                 Else
-                    If server Then
-                        lLen = Len(glDTS)
-                        NomServer = Mid(glDTS, 1, 4)
+                    If iNomServer Then
+                        lLen = Len(cLinea)
+                        NomServer = Mid(cLinea, 1, 4)
                         If NomServer = "WSID" Then
                             For i As Long = 1 To lLen
-                                NomServer = Mid(glDTS, 6, i)
+                                NomServer = Mid(cLinea, 6, i)
                             Next
-                            server = False
+                            iNomServer = False
                         End If
                     End If
 
                     If iInstanciaSQL Then
-                        lLen = Len(glDTS)
-                        cInstanciaSQL = Mid(glDTS, 1, 6)
+                        lLen = Len(cLinea)
+                        cInstanciaSQL = Mid(cLinea, 1, 6)
                         If cInstanciaSQL = "SERVER" Then
-                            lSube = InStr(glDTS & "\", "\") + 1
+                            lSube = InStr(cLinea & "\", "\") + 1
                             For i As Long = 1 To lLen
-                                cInstanciaSQL = Mid(glDTS, lSube, i)
+                                cInstanciaSQL = Mid(cLinea, lSube, i)
                             Next
                             iInstanciaSQL = False
                         End If
                     End If
 
                     If iUserConexion Then
-                        lLen = Len(glDTS)
-                        cUserConexion = Mid(glDTS, 1, 3)
+                        lLen = Len(cLinea)
+                        cUserConexion = Mid(cLinea, 1, 3)
                         If cUserConexion = "UID" Then
                             For i As Long = 1 To lLen
-                                cUserConexion = Mid(glDTS, 5, i)
+                                cUserConexion = Mid(cLinea, 5, i)
                             Next
                             iUserConexion = False
                         End If
                     End If
 
-                    If UserPassword Then
-                        lLen = Len(glDTS)
-                        cUserPassword = Mid(glDTS, 1, 3)
+                    If iUserPassword Then
+                        lLen = Len(cLinea)
+                        cUserPassword = Mid(cLinea, 1, 3)
                         If UCase(cUserPassword) = "PWD" Then
                             For i As Long = 1 To lLen
-                                cUserPassword = Mid(glDTS, 5, i)
+                                cUserPassword = Mid(cLinea, 5, i)
                             Next
-                            UserPassword = False
+                            iUserPassword = False
                         End If
                     End If
                 End If
