@@ -16,7 +16,6 @@ Public Class Form1
             Dim iUserConexion As Boolean = True
             Dim iUserPassword As Boolean = True
             Dim lSube As Long = 0
-            Dim lLen As Long
             Dim cLinea As String
 
             cArchivoDSN = Application.StartupPath + "\CrFile.dsn"
@@ -28,46 +27,34 @@ Public Class Form1
                 If String.IsNullOrEmpty(cLinea) Then
                 Else
                     If iNomServer Then
-                        lLen = Len(cLinea)
                         NomServer = Mid(cLinea, 1, 4)
                         If NomServer = "WSID" Then
-                            For i As Long = 1 To lLen
-                                NomServer = Mid(cLinea, 6, i)
-                            Next
+                            NomServer = Mid(cLinea, 6)
                             iNomServer = False
                         End If
                     End If
 
                     If iInstanciaSQL Then
-                        lLen = Len(cLinea)
                         cInstanciaSQL = Mid(cLinea, 1, 6)
                         If cInstanciaSQL = "SERVER" Then
                             lSube = InStr(cLinea & "\", "\") + 1
-                            For i As Long = 1 To lLen
-                                cInstanciaSQL = Mid(cLinea, lSube, i)
-                            Next
+                            cInstanciaSQL = Mid(cLinea, lSube)
                             iInstanciaSQL = False
                         End If
                     End If
 
                     If iUserConexion Then
-                        lLen = Len(cLinea)
                         cUserConexion = Mid(cLinea, 1, 3)
                         If cUserConexion = "UID" Then
-                            For i As Long = 1 To lLen
-                                cUserConexion = Mid(cLinea, 5, i)
-                            Next
+                            cUserConexion = Mid(cLinea, 5)
                             iUserConexion = False
                         End If
                     End If
 
                     If iUserPassword Then
-                        lLen = Len(cLinea)
                         cUserPassword = Mid(cLinea, 1, 3)
                         If UCase(cUserPassword) = "PWD" Then
-                            For i As Long = 1 To lLen
-                                cUserPassword = Mid(cLinea, 5, i)
-                            Next
+                            cUserPassword = Mid(cLinea, 5)
                             iUserPassword = False
                         End If
                     End If
