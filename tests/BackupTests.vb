@@ -1,5 +1,5 @@
-' WELVOVIA's jobs (W1 to W5 of the project's job list) through Form1 as the program shows it. W6
-' only calls End, which would end the test run, so it has no test.
+' WELVOVIA's jobs through Form1 as the program shows it. Salir only calls End, which would end the
+' test run, so it has no test.
 Public Class BackupTests
     Inherits Prueba
 
@@ -22,7 +22,7 @@ Public Class BackupTests
     End Function
 
     <Xunit.Fact>
-    Public Sub W1_AbreLaConexionYListaLosRespaldosGuardados()
+    Public Sub AbreLaConexionYListaLosRespaldosGuardados()
         Abrir()
         Xunit.Assert.Single(Mensajes)
         Xunit.Assert.Empty(Filas("master", "SELECT * FROM DBBACKUP"))
@@ -40,7 +40,7 @@ Public Class BackupTests
     End Sub
 
     <Xunit.Fact>
-    Public Sub W2_SinCrFileAvisaDelProblema()
+    Public Sub SinCrFileAvisaDelProblema()
         Dim Pantalla As New WELVOVIA.Form1
         Pantalla.Show()
         Xunit.Assert.StartsWith("Se presento un problema al leer el archivo: ", Mensajes(0))
@@ -51,7 +51,7 @@ Public Class BackupTests
     End Sub
 
     <Xunit.Fact>
-    Public Sub W3_RespaldaLaBaseYGuardaSuCarpeta()
+    Public Sub RespaldaLaBaseYGuardaSuCarpeta()
         CrearTienda()
         Dim Pantalla = Abrir()
         Pantalla.cboBaseDatos.Text = "SIDOPE"
@@ -69,7 +69,7 @@ Public Class BackupTests
     End Sub
 
     <Xunit.Fact>
-    Public Sub W4_ElijeElArchivoARestaurar()
+    Public Sub ElijeElArchivoARestaurar()
         Dim Pantalla = Abrir()
         Archivo = IO.Path.Combine(Datos, "SIDOPE.bak")
         IO.File.WriteAllText(Archivo, "")
@@ -80,7 +80,7 @@ Public Class BackupTests
     End Sub
 
     <Xunit.Fact>
-    Public Sub W5_RestauraLaBaseSoloSiSeConfirma()
+    Public Sub RestauraLaBaseSoloSiSeConfirma()
         CrearTienda()
         Ejecutar("SIDOPE", "INSERT INTO DIVISA (TIPO_DIVI) VALUES ('USD')")
         Dim Respaldo As String = IO.Path.Combine(Datos, "SIDOPE.bak")

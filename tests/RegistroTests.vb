@@ -1,7 +1,7 @@
 <Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
 
-' RegistroSidope's jobs (R1 to R5 of the project's job list) through Form2 as the program shows it.
-' R6 only calls End, which would end the test run, so it has no test.
+' RegistroSidope's jobs through Form2 as the program shows it. Closing the screen only calls End,
+' which would end the test run, so it has no test.
 Public Class RegistroTests
     Inherits Prueba
 
@@ -29,7 +29,7 @@ Public Class RegistroTests
     End Function
 
     <Xunit.Fact>
-    Public Sub R1_LaEmpresaRegistradaLlenaYBloqueaLosCampos()
+    Public Sub LaEmpresaRegistradaLlenaYBloqueaLosCampos()
         CrearTienda()
         Ejecutar("SIDOPE", "INSERT INTO CONTROL (COD_SUC,NRO_SUC,NOM_SUC,RIF_SUC,DIR_SUC,TLF_SUC,TLF_SUC1,CIU_SUC) VALUES ('001','002','OPTICA','J-1','AV 1','0212','0414','CARACAS')")
         Dim Pantalla As New RegistroSidope.Form2
@@ -39,7 +39,7 @@ Public Class RegistroTests
     End Sub
 
     <Xunit.Fact>
-    Public Sub R2_RegistraLaEmpresaSuLicenciaYLosCatalogosUnaVez()
+    Public Sub RegistraLaEmpresaSuLicenciaYLosCatalogosUnaVez()
         CrearTienda()
         Dim Claves = {RegistroSidope.Configuracion.ClaveSidope, RegistroSidope.Configuracion.ClaveDemo}
         RegistroSidope.Configuracion.ClaveSidope = "clave-1"
@@ -82,7 +82,7 @@ Public Class RegistroTests
     End Sub
 
     <Xunit.Fact>
-    Public Sub R3_CadaCampoObligatorioVacioDetieneElRegistro()
+    Public Sub CadaCampoObligatorioVacioDetieneElRegistro()
         CrearTienda()
         Dim Pantalla As New RegistroSidope.Form2
         Pantalla.Show()
@@ -98,7 +98,7 @@ Public Class RegistroTests
     End Sub
 
     <Xunit.Fact>
-    Public Sub R4_LaEmpresaYaConfiguradaNoEscribeNadaYSigue()
+    Public Sub LaEmpresaYaConfiguradaNoEscribeNadaYSigue()
         CrearTienda()
         Ejecutar("SIDOPE", "INSERT INTO CONTROL (COD_SUC,NRO_SUC,NOM_SUC,RIF_SUC,DIR_SUC,CIU_SUC) VALUES ('001','002','OPTICA','J-1','AV 1','CARACAS')")
         Registrar()
@@ -108,7 +108,7 @@ Public Class RegistroTests
     End Sub
 
     <Xunit.Fact>
-    Public Sub R5_EscribeCrFileYAbreLaPantallaDeRespaldo()
+    Public Sub EscribeCrFileYAbreLaPantallaDeRespaldo()
         CrearTienda()
         Ejecutar("master", "CREATE TABLE DBBACKUP (ID int IDENTITY(1,1) not NULL,NOM_BACKUP nvarchar(50) NULL,DIR_BACKUP nvarchar(50) NULL,HORA nvarchar(20) NULL,FEC_BACKUP smalldatetime NULL,COD_USU nvarchar(1) NULL)")
         Ejecutar("master", "INSERT INTO DBBACKUP (NOM_BACKUP,DIR_BACKUP) VALUES ('SIDOPE','/respaldos/')")
